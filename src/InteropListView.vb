@@ -5,7 +5,6 @@ Imports System.Text
 Imports BrightIdeasSoftware
 
 <ComClass("07458a0e-9ea1-48de-adf9-0f88242ee998", "2474192f-3b55-4d78-9403-307a7a2f636f", "c09dc5e6-32a5-4710-a435-e78837327620")> _
-<Guid("07458a0e-9ea1-48de-adf9-0f88242ee998")> _
 Partial Public Class InteropListView
     Inherits UserControl
 
@@ -686,6 +685,7 @@ Partial Public Class InteropListView
 
     <DispId(42)> _
     Sub InsertItem(ByRef items() As String, ByVal index As Integer, ByVal encoding As Integer)
+        If Not encoding = -1 Then items = Convert(items, encoding)
         Dim lvi As New ListViewItem(items)
         lv.Items.Insert(index, lvi)
     End Sub
