@@ -14,7 +14,8 @@ Friend Module ComRegistration
                 miscStatus.SetValue("", "131457")
             End Using
             Using typeLib As RegistryKey = key.CreateSubKey("TypeLib")
-                typeLib.SetValue("", Marshal.GetTypeLibGuidForAssembly(t.Assembly).ToString("B"))
+                Dim typeLibId As New Guid(DirectCast(Attribute.GetCustomAttribute(t.Assembly, GetType(GuidAttribute)), GuidAttribute).Value)
+                typeLib.SetValue("", typeLibId.ToString("B"))
             End Using
             Using version As RegistryKey = key.CreateSubKey("Version")
                 Dim v As Version = t.Assembly.GetName().Version
