@@ -879,7 +879,7 @@ Partial Public Class InteropListView
         ' Inserting from the last buffer item to the first at one fixed index keeps buffer
         ' order. For example, buffer A,B,C pasted at 5 gives A at 5, B at 6, C at 7.
         For j = Me.lvBuffer.Items.Count - 1 To 0 Step -1
-            lv.Items.Insert(insertionPoint, lvBuffer.Items(j).Clone)
+            lv.Items.Insert(insertionPoint, CopyItem(lvBuffer.Items(j)))
         Next
         If wasInTileMode Then lv.View = System.Windows.Forms.View.Tile
         lv.EndUpdate()
@@ -897,11 +897,20 @@ Partial Public Class InteropListView
         Dim j As Integer
         j = Me.lvBuffer.Items.Count - 1
         For i = 0 To j
-            lv.Items.Add(lvBuffer.Items(i).Clone)
+            lv.Items.Add(CopyItem(lvBuffer.Items(i)))
         Next
         lv.EndUpdate()
         RenumberSubtitles()
     End Sub
+
+    ''' <summary>
+    ''' A copy of the item for lv. Mono's ListViewItem.Clone leaves the copy's subitems owned by
+    ''' the original item, so lv would draw them at the original's place.
+    ''' </summary>
+    Private Shared Function CopyItem(ByVal item As ListViewItem) As ListViewItem
+        Dim subItems As ListViewItem.ListViewSubItem() = item.SubItems.Cast(Of ListViewItem.ListViewSubItem)().Select(Function(subItem) New ListViewItem.ListViewSubItem(Nothing, subItem.Text, subItem.ForeColor, subItem.BackColor, subItem.Font)).ToArray()
+        Return New ListViewItem(subItems, item.ImageIndex) With {.UseItemStyleForSubItems = item.UseItemStyleForSubItems}
+    End Function
 
     <DispId(62)> _
     Sub ManualRefresh()
@@ -1120,7 +1129,7 @@ Partial Public Class InteropListView
         lvBuffer.BeginUpdate()
 
         For Each itm As ListViewItem In itemsToMove
-            lv.Items.Insert(insertionPoint, itemsToMove(i).Clone)
+            lv.Items.Insert(insertionPoint, CopyItem(itemsToMove(i)))
             i -= 1
             lvBuffer.Items.Add(itm.Clone)
         Next

@@ -54,6 +54,7 @@ Public Class BufferTests
             Assert.Equal(1, c.PreopInsertionPoint)
             Assert.Equal(5, c.ListCount)
             Assert.Equal({"text 2", "text 3"}, Texts(c.lv, 1).Skip(1).Take(2))
+            Assert.Equal(c.lv.Items(2).Bounds.Y, c.lv.Items(2).SubItems(1).Bounds.Y)
             ' The buffer was selected through SendMessage before the paste.
             Assert.Equal({0, 1}, SelectedRows(c.lvBuffer))
             c.PasteSelectionAtEOF()
