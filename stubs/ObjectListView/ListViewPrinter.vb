@@ -37,12 +37,15 @@ Public Class ListViewPrinter
     End Sub
 
     Public Sub PrintPreview()
+        ' Mono's preview and print dialog each keep the print controller that the other set.
+        PrintController = New StandardPrintController()
         Using dialog As New PrintPreviewDialog With {.Document = Me}
             dialog.ShowDialog()
         End Using
     End Sub
 
     Public Sub PrintWithDialog()
+        PrintController = New StandardPrintController()
         Using dialog As New PrintDialog With {.Document = Me}
             If dialog.ShowDialog() = DialogResult.OK Then Print()
         End Using
@@ -53,9 +56,26 @@ Public Class ListViewPrinter
         nextRow = 0
     End Sub
 
+    Protected Overrides Sub OnQueryPageSettings(ByVal e As QueryPageSettingsEventArgs)
+        MyBase.OnQueryPageSettings(e)
+        ' Mono's preview draws each page on its paper upright, so a landscape page is previewed
+        ' on paper turned by hand.
+        If PrintController.IsPreview AndAlso e.PageSettings.Landscape Then
+            Dim paper As PaperSize = e.PageSettings.PaperSize
+            e.PageSettings.PaperSize = New PaperSize(paper.PaperName, paper.Height, paper.Width)
+            e.PageSettings.Landscape = False
+        End If
+    End Sub
+
     Protected Overrides Sub OnPrintPage(ByVal e As PrintPageEventArgs)
         MyBase.OnPrintPage(e)
         Dim bounds As RectangleF = e.MarginBounds
+        If Not PrintController.IsPreview Then
+            ' On a printer Mono places text in points whatever the page unit, so the page is
+            ' drawn in points there; the margins come in hundredths of an inch.
+            e.Graphics.PageUnit = GraphicsUnit.Point
+            bounds = New RectangleF(bounds.X * 0.72F, bounds.Y * 0.72F, bounds.Width * 0.72F, bounds.Height * 0.72F)
+        End If
         Dim y As Single = bounds.Top
         If Not String.IsNullOrEmpty(Header) Then
             y += DrawBlock(e.Graphics, Header, HeaderFormat, HeaderFormat.Font, bounds.Left, y, bounds.Width, StringAlignment.Near)
