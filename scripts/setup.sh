@@ -9,9 +9,11 @@ fi
 locale -a | grep -qx en_US.iso88591 || localedef -i en_US -f ISO-8859-1 en_US.ISO-8859-1
 export LANG=en_US.ISO-8859-1 LC_ALL=en_US.ISO-8859-1
 if [ -z "$DISPLAY" ]; then
-    export DISPLAY=:99
-    [ -e /tmp/.X11-unix/X99 ] || { Xvfb :99 -screen 0 1280x1024x24 >/dev/null 2>&1 & }
-    for i in $(seq 50); do [ -e /tmp/.X11-unix/X99 ] && break; sleep 0.1; done
+    n=99
+    while [ -e /tmp/.X$n-lock ]; do n=$((n + 1)); done
+    Xvfb :$n -screen 0 1280x1024x24 >/dev/null 2>&1 &
+    export DISPLAY=:$n
+    for i in $(seq 50); do [ -e /tmp/.X11-unix/X$n ] && break; sleep 0.1; done
 fi
 
 # A CUPS-PDF queue as the default printer when there is no printer, for the print jobs.
