@@ -25,6 +25,20 @@ Module Program
         list = New InteropListView.InteropListView With {.Dock = DockStyle.Fill}
         form = New Form With {.Text = title, .Size = New Drawing.Size(900, 600)}
         form.Controls.Add(list)
+        AddHandler list.Click, Sub() Log("Click")
+        AddHandler list.DblClick, Sub(clickedItem) Log("DblClick", clickedItem)
+        AddHandler list.LV1GotFocus, Sub() Log("LV1GotFocus")
+        AddHandler list.LV2GotFocus, Sub() Log("LV2GotFocus")
+        AddHandler list.ItemClick, Sub(index) Log("ItemClick", index)
+        AddHandler list.MouseDownRight, Sub() Log("MouseDownRight")
+        AddHandler list.DragDropEvent, Sub(targetIndex) Log("DragDropEvent", targetIndex)
+        AddHandler list.lvSelectedIndexChanged, Sub() Log("lvSelectedIndexChanged")
+        AddHandler list.KeyPress, Sub(keyAscii) Log("KeyPress", keyAscii)
+        AddHandler list.KeyDown, Sub(keyCode, shift) Log("KeyDown", keyCode, shift)
+        AddHandler list.KeyUp, Sub(keyCode, shift) Log("KeyUp", keyCode, shift)
+        AddHandler list.EscPressed, Sub() Log("EscPressed")
+        AddHandler list.EnterPressed, Sub(index) Log("EnterPressed", index)
+        AddHandler list.SortOrderChanged, Sub(weCanPaste) Log("SortOrderChanged", weCanPaste)
         For Each line As String In System.IO.File.ReadAllLines(args(0))
             list.AddItem(Split(line, "||"))
         Next
@@ -40,62 +54,6 @@ Module Program
 
     Private Sub Log(ByVal name As String, ParamArray values() As Object)
         Console.WriteLine(Trim(name & " " & Join(Array.ConvertAll(values, Function(v) CStr(v)), " ")))
-    End Sub
-
-    Private Sub list_Click() Handles list.Click
-        Log("Click")
-    End Sub
-
-    Private Sub list_DblClick(ByVal clickedItem As Integer) Handles list.DblClick
-        Log("DblClick", clickedItem)
-    End Sub
-
-    Private Sub list_LV1GotFocus() Handles list.LV1GotFocus
-        Log("LV1GotFocus")
-    End Sub
-
-    Private Sub list_LV2GotFocus() Handles list.LV2GotFocus
-        Log("LV2GotFocus")
-    End Sub
-
-    Private Sub list_ItemClick(ByVal index As Integer) Handles list.ItemClick
-        Log("ItemClick", index)
-    End Sub
-
-    Private Sub list_MouseDownRight() Handles list.MouseDownRight
-        Log("MouseDownRight")
-    End Sub
-
-    Private Sub list_DragDropEvent(ByVal targetIndex As Integer) Handles list.DragDropEvent
-        Log("DragDropEvent", targetIndex)
-    End Sub
-
-    Private Sub list_lvSelectedIndexChanged() Handles list.lvSelectedIndexChanged
-        Log("lvSelectedIndexChanged")
-    End Sub
-
-    Private Sub list_KeyPress(ByVal KeyAscii As Short) Handles list.KeyPress
-        Log("KeyPress", KeyAscii)
-    End Sub
-
-    Private Sub list_KeyDown(ByVal KeyCode As Short, ByVal Shift As Short) Handles list.KeyDown
-        Log("KeyDown", KeyCode, Shift)
-    End Sub
-
-    Private Sub list_KeyUp(ByVal KeyCode As Short, ByVal Shift As Short) Handles list.KeyUp
-        Log("KeyUp", KeyCode, Shift)
-    End Sub
-
-    Private Sub list_EscPressed() Handles list.EscPressed
-        Log("EscPressed")
-    End Sub
-
-    Private Sub list_EnterPressed(ByVal index As Integer) Handles list.EnterPressed
-        Log("EnterPressed", index)
-    End Sub
-
-    Private Sub list_SortOrderChanged(ByVal WeCanPaste As Boolean) Handles list.SortOrderChanged
-        Log("SortOrderChanged", WeCanPaste)
     End Sub
 
     Private Sub list_OKClicked() Handles list.OKClicked
