@@ -1,12 +1,11 @@
-Imports System.ComponentModel
-
 ''' <summary>
 ''' What the control needs to behave as an ActiveX control: OLE colours for COM hosts, and
 ''' focus tracking so that Leave, Validating and Validated reach the user control itself.
 ''' </summary>
 Friend Module ActiveXControlHelpers
 
-    ' Windows' system colour indexes (COLOR_SCROLLBAR = 0 …), which OLE colours &H800000nn name.
+    ' Windows' system colour indexes (COLOR_SCROLLBAR = 0 …; 25 is unused), which OLE colours
+    ' &H800000nn name.
     ' Mono's ColorTranslator reads and writes system colours as plain RGB values.
     Private ReadOnly systemColorIndexes As KnownColor() = {
         KnownColor.ScrollBar, KnownColor.Desktop, KnownColor.ActiveCaption, KnownColor.InactiveCaption,
