@@ -25,6 +25,9 @@ Module Program
         list = New InteropListView.InteropListView With {.Dock = DockStyle.Fill}
         form = New Form With {.Text = title, .Size = New Drawing.Size(900, 600)}
         form.Controls.Add(list)
+        ' Under Mono a ListView whose handle is made before its form is shown keeps a blank
+        ' header that takes no clicks; setting View again once the form is shown lays it out.
+        AddHandler form.Shown, Sub() list.View = InteropListView.InteropListView.ViewType.Details
         AddHandler list.Click, Sub() Log("Click")
         AddHandler list.DblClick, Sub(clickedItem) Log("DblClick", clickedItem)
         AddHandler list.LV1GotFocus, Sub() Log("LV1GotFocus")
