@@ -1,8 +1,9 @@
 #!/usr/bin/env bash
-# Installs what is needed, builds everything and runs the tests under Mono, Xvfb and the Latin-1 locale.
+# Installs what is needed, a printer among it, builds everything and runs the tests under Mono, Xvfb and the Latin-1 locale.
 set -eo pipefail
 cd "$(dirname "$0")/.."
 . scripts/setup.sh
+setup_printer
 dotnet build example -nologo -v q
 dotnet build tests -nologo -v q
 runner="$(dotnet nuget locals global-packages -l | sed 's/^global-packages: //')/xunit.runner.console/2.9.3/tools/net48/xunit.console.exe"
