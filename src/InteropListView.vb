@@ -868,12 +868,12 @@ Partial Public Class InteropListView
         ' The inserts are done in Details view, and the original view is restored afterwards.
         If wasInTileMode Then lv.View = System.Windows.Forms.View.Details
         j = Me.lvBuffer.Items.Count - 1
-        ' Every column's remembered order is set to None. Each comparer assignment triggers a
-        ' sort, and only the last column's comparer remains installed for the Sort call below.
+        ' Every column's remembered order is set to None, and no comparer stays installed, so
+        ' neither the Sort call below nor the inserts reorder the rows.
         ColumnSortOrder(0) = System.Windows.Forms.SortOrder.None
         For i = 0 To ColumnSortOrder.Length - 1
             ColumnSortOrder(i) = System.Windows.Forms.SortOrder.None
-            lv.ListViewItemSorter = New ListViewItemComparer(i, System.Windows.Forms.SortOrder.None)
+            lv.ListViewItemSorter = Nothing
         Next
         lv.Sort()
         ' Inserting from the last buffer item to the first at one fixed index keeps buffer
@@ -896,6 +896,8 @@ Partial Public Class InteropListView
         Dim i As Integer
         Dim j As Integer
         j = Me.lvBuffer.Items.Count - 1
+        ' An installed comparer would sort each added row in by its old number.
+        lv.ListViewItemSorter = Nothing
         For i = 0 To j
             lv.Items.Add(CopyItem(lvBuffer.Items(i)))
         Next
@@ -1128,6 +1130,8 @@ Partial Public Class InteropListView
         lvBuffer.Items.Clear()
         lvBuffer.BeginUpdate()
 
+        ' An installed comparer would sort each inserted row in by its old number.
+        lv.ListViewItemSorter = Nothing
         For Each itm As ListViewItem In itemsToMove
             lv.Items.Insert(insertionPoint, CopyItem(itemsToMove(i)))
             i -= 1
@@ -1233,7 +1237,8 @@ Partial Public Class InteropListView
     End Sub
 
     ''' <summary>
-    ''' First puts the rows back in number order, then rewrites each number from its position.
+    ''' First puts the rows back in number order when another sort shows them, then rewrites
+    ''' each number from its position.
     ''' For example, rows 0 to 2 become "0001", "0002", "0003"; past 9999 the format widens to
     ''' "10000". After that it re-applies the user's column sort. An order of None on that
     ''' column leaves the rows in number order.
@@ -1241,9 +1246,11 @@ Partial Public Class InteropListView
     <DispId(71)> _
     Sub RenumberSubtitles()
         ColumnSortOrder(0) = System.Windows.Forms.SortOrder.Ascending
-        ' Sorting on the old numbers before renumbering closes the gaps left by deleted rows
-        ' without reordering what is left.
-        lv.ListViewItemSorter = New ListViewItemComparer(0, SortOrder.Ascending)
+        ' When the list is sorted by another column or by number descending, sorting on the
+        ' old numbers before renumbering puts the rows back in number order without reordering
+        ' what is left. Sorted by number ascending, each row's place is already its order, and
+        ' rows dropped or pasted there keep the place they were given.
+        If Not m_SortedByNumberAscending Then lv.ListViewItemSorter = New ListViewItemComparer(0, SortOrder.Ascending)
         lv.BeginUpdate()
         For i = 0 To lv.Items.Count - 1
             lv.Items(i).Text = Format(i + 1, "0000")

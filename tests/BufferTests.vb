@@ -45,6 +45,7 @@ Public Class BufferTests
     <Fact>
     Sub PasteInsertsTheBufferInItsOrderAtTheInsertionPoint()
         Using c = NewControl(5)
+            c.SetItemText(4, 15, "RTL")
             c.PasteSelection(0)
             Assert.Equal(5, c.ListCount)
             c.SelectItem(1)
@@ -53,13 +54,19 @@ Public Class BufferTests
             c.PasteSelection(1)
             Assert.Equal(1, c.PreopInsertionPoint)
             Assert.Equal(5, c.ListCount)
-            Assert.Equal({"text 2", "text 3"}, Texts(c.lv, 1).Skip(1).Take(2))
+            Assert.Equal({"text 1", "text 2", "text 3", "text 4", "text 5"}, Texts(c.lv, 1))
             Assert.Equal(c.lv.Items(2).Bounds.Y, c.lv.Items(2).SubItems(1).Bounds.Y)
             ' The buffer was selected through SendMessage before the paste.
             Assert.Equal({0, 1}, SelectedRows(c.lvBuffer))
             c.PasteSelectionAtEOF()
             Assert.Equal(7, c.ListCount)
             Assert.Equal({"0001", "0002", "0003", "0004", "0005", "0006", "0007"}, Texts(c.lv))
+            Assert.Equal({"text 1", "text 2", "text 3", "text 4", "text 5", "text 2", "text 3"}, Texts(c.lv, 1))
+            ' Sorted by number ascending again through the header, the rows are still appended.
+            Raise(c.lv, "OnColumnClick", New ColumnClickEventArgs(0))
+            Raise(c.lv, "OnColumnClick", New ColumnClickEventArgs(0))
+            c.PasteSelectionAtEOF()
+            Assert.Equal({"text 2", "text 3", "text 2", "text 3"}, Texts(c.lv, 1).Skip(5))
         End Using
     End Sub
 
@@ -71,6 +78,8 @@ Public Class BufferTests
                 c.AddItem(Row(10001 - i))
             Next
             c.EndUpdate()
+            ' Shown by number descending, the rows are put back in number order first.
+            Raise(c.lv, "OnColumnClick", New ColumnClickEventArgs(0))
             c.RenumberSubtitles()
             Assert.Equal("0001", c.GetItemText(0, 0))
             Assert.Equal("text 1", c.GetItemText(0, 1))

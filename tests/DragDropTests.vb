@@ -30,11 +30,20 @@ Public Class DragDropTests
             Assert.Equal({"text 1", "text 2", "a", "b", "text 3", "text 4"}, rowsAtEvent)
             Assert.Equal({"a", "b"}, Texts(c.lvBuffer, 1))
             Assert.Equal({"0001", "0002", "0003", "0004", "0005", "0006"}, Texts(c.lv))
+            Assert.Equal(rowsAtEvent, Texts(c.lv, 1))
             Assert.Equal(2, c.lv2.Items.Count)
 
             c.lv.InsertionMark.Index = -1
             Raise(c.lv, "OnDragDrop", Drop(dragged))
             Assert.Equal(6, c.ListCount)
+
+            ' Sorted by number ascending again through the header, a drop still keeps its place.
+            Raise(c.lv, "OnColumnClick", New ColumnClickEventArgs(0))
+            Raise(c.lv, "OnColumnClick", New ColumnClickEventArgs(0))
+            c.lv.InsertionMark.Index = 5
+            c.lv.InsertionMark.AppearsAfterItem = False
+            Raise(c.lv, "OnDragDrop", Drop(dragged))
+            Assert.Equal({"text 1", "text 2", "a", "b", "text 3", "a", "b", "text 4"}, Texts(c.lv, 1))
         End Using
     End Sub
 
