@@ -1504,7 +1504,7 @@ Partial Public Class InteropListView
         If Not lv2.Visible Then Return
         If lv.Items.Count = 0 Or lv2.Items.Count = 0 Then Return
         If m_syncEnabled Then
-            lv2.TopItem = lv2.Items(lv.TopItem.Index)
+            lv2.TopItem = lv2.Items(Math.Min(lv.TopItem.Index, lv2.Items.Count - 1))
         End If
     End Sub
 
@@ -1512,7 +1512,7 @@ Partial Public Class InteropListView
         If Not lv2.Visible Then Return
         If lv.Items.Count = 0 Or lv2.Items.Count = 0 Then Return
         If m_syncEnabled Then
-            lv.TopItem = lv.Items(lv2.TopItem.Index)
+            lv.TopItem = lv.Items(Math.Min(lv2.TopItem.Index, lv.Items.Count - 1))
         End If
     End Sub
 
@@ -1525,10 +1525,10 @@ Partial Public Class InteropListView
             Dim index As Integer = sender.TopItem.Index
             Dim thisItem As ListViewItem
             If sender.Name = "lv2" Then
-                thisItem = lv.Items(index)
+                thisItem = lv.Items(Math.Min(index, lv.Items.Count - 1))
                 lv.TopItem = thisItem
             Else
-                thisItem = lv2.Items(index)
+                thisItem = lv2.Items(Math.Min(index, lv2.Items.Count - 1))
                 lv2.TopItem = thisItem
             End If
         End If

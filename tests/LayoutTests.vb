@@ -59,6 +59,12 @@ Public Class LayoutTests
             c.SyncEnabled = False
             SendWndProc(c.lv, &H20A, wheelDown, lParam)
             Assert.NotEqual(c.lv.TopItem.Index, c.lv2.TopItem.Index)
+            ' Past the end of a shorter lv2, lv2 stays at its last row.
+            c.SyncEnabled = True
+            c.Clear2()
+            c.AddItem2(Row(1))
+            SendWndProc(c.lv, &H20A, wheelDown, lParam)
+            Assert.Equal(0, c.lv2.TopItem.Index)
         End Using
     End Sub
 
