@@ -1373,6 +1373,8 @@ Partial Public Class InteropListView
         sf.FormatFlags = StringFormatFlags.FitBlackBox Or StringFormatFlags.MeasureTrailingSpaces Or StringFormatFlags.LineLimit Or StringFormatFlags.NoClip
         Dim retSize As New SizeF
         retSize = g.MeasureString(szText, f, Integer.MaxValue, sf)
+        g.Dispose()
+        sf.Dispose()
         Return retSize
     End Function
 
@@ -1700,7 +1702,7 @@ Partial Public Class InteropListView
     End Class
 
     ''' <summary>
-    ''' Column sort for lv. A column is treated as numeric when x's text passes IsNumeric, and
+    ''' Column sort for lv. A pair is compared as numbers when both texts pass IsNumeric, and
     ''' numbers compare as Single, so "9" sorts before "10". Text compares with String.Compare,
     ''' where "10" sorts before "9".
     ''' </summary>
@@ -1717,7 +1719,7 @@ Partial Public Class InteropListView
         Public Function Compare(ByVal x As Object, ByVal y As Object) As Integer Implements IComparer.Compare
             Dim output As Integer
             Dim columnText As String = DirectCast(x, ListViewItem).SubItems(col).Text
-            Dim isNumber As Boolean = IsNumeric(columnText)
+            Dim isNumber As Boolean = IsNumeric(columnText) AndAlso IsNumeric(DirectCast(y, ListViewItem).SubItems(col).Text)
             ' Column 6 (Row) is always compared as text, even when it holds digits.
             If col = 6 Then isNumber = False
             Try
