@@ -129,7 +129,7 @@ Partial Public Class InteropListView
         End If
     End Sub
 
-    Private Sub UserControl_LostFocus(sender As Object, e As System.EventArgs) Handles Me.LostFocus
+    Private Sub InteropListView_LostFocus(sender As Object, e As System.EventArgs) Handles Me.LostFocus
         ActiveXControlHelpers.HandleFocus(Me)
     End Sub
 
@@ -166,7 +166,7 @@ Partial Public Class InteropListView
         ' Listen for operating system messages
         Const WM_SETFOCUS As Integer = 7
         Const WM_PARENTNOTIFY = 528
-        Const MK_BUTTON = 513 'Mouse Click on client control
+        Const WM_LBUTTONDOWN = 513 'Mouse Click on client control
         Const WM_DESTROY As Integer = &H2
 
         Select Case m.Msg
@@ -178,7 +178,7 @@ Partial Public Class InteropListView
             ' is outside the control.
             Case WM_PARENTNOTIFY
                 'Here we check for a click on a child control or its bounding area
-                If m.WParam.ToInt32 = MK_BUTTON OrElse m.WParam.ToInt32 = 516 Then 'MK_RBUTTON = down 516
+                If m.WParam.ToInt32 = WM_LBUTTONDOWN OrElse m.WParam.ToInt32 = 516 Then 'WM_RBUTTONDOWN = 516
                     If Me.ContainsFocus = False Then Me.OnEnter(New EventArgs)
                 End If
             ' Dispose destroys the handle and sends WM_DESTROY again. By then Disposing is
@@ -194,7 +194,7 @@ Partial Public Class InteropListView
         MyBase.WndProc(m)
     End Sub
 
-    Private Sub InteropUserControl_ControlAdded(sender As Object, e As System.Windows.Forms.ControlEventArgs) Handles Me.ControlAdded
+    Private Sub InteropListView_ControlAdded(sender As Object, e As System.Windows.Forms.ControlEventArgs) Handles Me.ControlAdded
         ActiveXControlHelpers.WireUpHandlers(e.Control, AddressOf ValidationHandler)
     End Sub
 
@@ -250,12 +250,12 @@ Partial Public Class InteropListView
                 Dim selectedList As SelectedIndexCollection
                 selectedList = lv.SelectedIndices
                 totalItems = selectedList.Count
-                Dim subItems(totalItems - 1) As Integer
+                Dim indexes(totalItems - 1) As Integer
                 For Each selectedItem In selectedList
-                    subItems(i) = selectedItem
+                    indexes(i) = selectedItem
                     i = i + 1
                 Next
-                Return subItems
+                Return indexes
             Catch ex As System.Exception
             End Try
         End Get
@@ -275,13 +275,13 @@ Partial Public Class InteropListView
                 Dim selectedList As SelectedListViewItemCollection
                 selectedList = lv.SelectedItems
                 totalItems = selectedList.Count
-                Dim subItems(totalItems - 1) As Integer
+                Dim indexes(totalItems - 1) As Integer
                 For Each listitem As ListViewItem In selectedList
-                    subItems(i) = CInt(listitem.Text) - 1
+                    indexes(i) = CInt(listitem.Text) - 1
                     i = i + 1
                 Next
-                Array.Sort(subItems)
-                Return subItems
+                Array.Sort(indexes)
+                Return indexes
             Catch ex As System.Exception
             End Try
         End Get
@@ -919,7 +919,7 @@ Partial Public Class InteropListView
         Refresh()
     End Sub
 
-    Private p As ListViewPrinter
+    Private printer As ListViewPrinter
 
     ''' <summary>
     ''' The printer is created and styled on first use only. Later calls just change the header
@@ -927,35 +927,35 @@ Partial Public Class InteropListView
     ''' </summary>
     <DispId(63)> _
     Sub ShowPageSetup()
-        If p Is Nothing Then SetupListViewPrint()
-        p.PageSetup()
+        If printer Is Nothing Then SetupListViewPrint()
+        printer.PageSetup()
     End Sub
 
     <DispId(64)> _
     Sub ShowPrintPreview(ByVal headerTitle As String)
-        If p Is Nothing Then SetupListViewPrint()
-        p.Header = headerTitle
-        p.PrintPreview()
+        If printer Is Nothing Then SetupListViewPrint()
+        printer.Header = headerTitle
+        printer.PrintPreview()
     End Sub
 
     <DispId(65)> _
     Sub ShowPrintDialog(ByVal headerTitle As String)
-        If p Is Nothing Then SetupListViewPrint()
-        p.Header = headerTitle
-        p.PrintWithDialog()
+        If printer Is Nothing Then SetupListViewPrint()
+        printer.Header = headerTitle
+        printer.PrintWithDialog()
     End Sub
 
     Private Sub SetupListViewPrint()
-        If p Is Nothing Then p = New ListViewPrinter
-        p.ListView = lv
-        p.IsListHeaderOnEachPage = False
-        p.AlwaysCenterListHeader = False
-        p.HeaderFormat.Font = New Font("Tahoma", 10)
-        p.HeaderFormat.BackgroundColor = Color.White
-        p.HeaderFormat.TextColor = Color.Black
+        If printer Is Nothing Then printer = New ListViewPrinter
+        printer.ListView = lv
+        printer.IsListHeaderOnEachPage = False
+        printer.AlwaysCenterListHeader = False
+        printer.HeaderFormat.Font = New Font("Tahoma", 10)
+        printer.HeaderFormat.BackgroundColor = Color.White
+        printer.HeaderFormat.TextColor = Color.Black
         Dim borderColor As Color = Color.FromArgb(195, 195, 205)
         Dim borderWidth As Integer = 1
-        With p.ListHeaderFormat
+        With printer.ListHeaderFormat
             .TopBorderColor = borderColor
             .BottomBorderColor = borderColor
             .LeftBorderColor = borderColor
@@ -966,7 +966,7 @@ Partial Public Class InteropListView
             .RightBorderWidth = borderWidth
             .Font = New Font("Tahoma", 8.25!)
         End With
-        With p.CellFormat
+        With printer.CellFormat
             .TopBorderColor = borderColor
             .BottomBorderColor = borderColor
             .LeftBorderColor = borderColor
@@ -976,7 +976,7 @@ Partial Public Class InteropListView
             .LeftBorderWidth = borderWidth
             .RightBorderWidth = borderWidth
         End With
-        p.ListFont = New Font("Tahoma", 8.25!)
+        printer.ListFont = New Font("Tahoma", 8.25!)
     End Sub
 
     <DispId(1)> Public Shadows Event Click()                                                            'FIRED
@@ -1015,8 +1015,8 @@ Partial Public Class InteropListView
     ''' </summary>
     Private Sub lv_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles lv.KeyDown
         If e.KeyCode = Keys.Enter AndAlso Me.lv.SelectedItems.Count > 0 Then
-            Dim lvi As Integer = CInt(Me.lv.SelectedItems(0).Text) - 1
-            RaiseEvent EnterPressed(lvi)
+            Dim index As Integer = CInt(Me.lv.SelectedItems(0).Text) - 1
+            RaiseEvent EnterPressed(index)
         End If
         If e.Control = True Then
             'Catch CTRL-A+C+O+P+V+X keys necessary for accelerators
@@ -1297,10 +1297,10 @@ Partial Public Class InteropListView
         encoding = CharsetToCodepage(encoding)
         Dim ANSIEncoding As System.Text.Encoding = System.Text.Encoding.GetEncoding(0)
         'convert text from ansi codepage
-        Dim asciiBuffer As Byte() = ANSIEncoding.GetBytes(text)
+        Dim ansiBytes As Byte() = ANSIEncoding.GetBytes(text)
         'convert text to unicode
-        Dim unicodeEncoding As System.Text.Encoding = System.Text.Encoding.GetEncoding(encoding)
-        Return unicodeEncoding.GetString(asciiBuffer)
+        Dim charsetEncoding As System.Text.Encoding = System.Text.Encoding.GetEncoding(encoding)
+        Return charsetEncoding.GetString(ansiBytes)
     End Function
 
     <DispId(72)> _
@@ -1502,7 +1502,7 @@ Partial Public Class InteropListView
     ''' Keeps row positions aligned: lv2 shows the same top index as lv. It does nothing when
     ''' lv2 is hidden, either list is empty, or sync is off.
     ''' </summary>
-    Private Sub lv1_Scroll(sender As Object, e As EventArgs) Handles lv.Scroll
+    Private Sub lv_Scroll(sender As Object, e As EventArgs) Handles lv.Scroll
         If Not lv2.Visible Then Return
         If lv.Items.Count = 0 Or lv2.Items.Count = 0 Then Return
         If m_syncEnabled Then
