@@ -477,7 +477,7 @@ Partial Public Class InteropListView
     <DispId(23)> _
     ReadOnly Property BufferCanPaste As Boolean
         Get
-            If lvBuffer.Items.Count > 0 Then Return True Else Return False
+            Return lvBuffer.Items.Count > 0
         End Get
     End Property
 
@@ -735,9 +735,8 @@ Partial Public Class InteropListView
 
     <DispId(50)> _
     Sub SetItemText(ByVal itemIndex As Integer, ByVal subItemIndex As Integer, ByVal text As String)
-        Dim beforeText As String = lv.Items(itemIndex).SubItems(subItemIndex).Text
         Dim subtitleNumber As Integer = CInt(lv.Items(itemIndex).Text) - 1
-        lv.Items(itemIndex).SubItems(subItemIndex).Text() = text
+        lv.Items(itemIndex).SubItems(subItemIndex).Text = text
     End Sub
 
     <DispId(51)> _
@@ -785,7 +784,7 @@ Partial Public Class InteropListView
     ''' visible lists get it to cut flicker while they repaint.
     ''' </summary>
     Private Sub SetDoubleBuffered(ByVal control As Control, ByVal enable As Boolean)
-        Dim doubleBufferPropertyInfo As PropertyInfo = control.[GetType]().GetProperty("DoubleBuffered", BindingFlags.Instance Or BindingFlags.NonPublic)
+        Dim doubleBufferPropertyInfo As PropertyInfo = control.GetType().GetProperty("DoubleBuffered", BindingFlags.Instance Or BindingFlags.NonPublic)
         doubleBufferPropertyInfo.SetValue(control, enable, Nothing)
     End Sub
 
@@ -867,14 +866,13 @@ Partial Public Class InteropListView
         wasInTileMode = (lv.View = System.Windows.Forms.View.Tile)
         ' The inserts are done in Details view, and the original view is restored afterwards.
         If wasInTileMode Then lv.View = System.Windows.Forms.View.Details
-        j = Me.lvBuffer.Items.Count - 1
         ' Every column's remembered order is set to None, and no comparer stays installed, so
         ' neither the Sort call below nor the inserts reorder the rows.
         ColumnSortOrder(0) = System.Windows.Forms.SortOrder.None
         For i = 0 To ColumnSortOrder.Length - 1
             ColumnSortOrder(i) = System.Windows.Forms.SortOrder.None
-            lv.ListViewItemSorter = Nothing
         Next
+        lv.ListViewItemSorter = Nothing
         lv.Sort()
         ' Inserting from the last buffer item to the first at one fixed index keeps buffer
         ' order. For example, buffer A,B,C pasted at 5 gives A at 5, B at 6, C at 7.
@@ -1023,11 +1021,10 @@ Partial Public Class InteropListView
             Select Case e.KeyCode
                 Case Keys.A, Keys.C, Keys.O, Keys.P, Keys.V, Keys.X
                     ' The key name is passed as text, for example "V" for Ctrl+V.
-                    RaiseEvent ControlPressed(CType(e.KeyCode, Keys).ToString)
+                    RaiseEvent ControlPressed(e.KeyCode.ToString)
                     'Mark SuppressKeyPress so KeyPress isn't fired.
                     e.Handled = True
                     e.SuppressKeyPress = True
-                Case Else
             End Select
         End If
     End Sub
@@ -1159,11 +1156,11 @@ Partial Public Class InteropListView
         ' ascending again.
         currentSortedColumn = e.Column
         ColumnSortOrder(e.Column) += 1
-        If CInt(ColumnSortOrder(e.Column)) > 2 Then ColumnSortOrder(e.Column) = System.Windows.Forms.SortOrder.Ascending
-        currentSortedColumnOrder = CInt(ColumnSortOrder(e.Column))
+        If ColumnSortOrder(e.Column) > SortOrder.Descending Then ColumnSortOrder(e.Column) = System.Windows.Forms.SortOrder.Ascending
+        currentSortedColumnOrder = ColumnSortOrder(e.Column)
         ' True only for an ascending sort on the number column. The host receives it as
         ' WeCanPaste, so any other sort reports that pasting by position is not meaningful.
-        Me.m_SortedByNumberAscending = If((e.Column = 0) AndAlso ColumnSortOrder(e.Column) = System.Windows.Forms.SortOrder.Ascending, True, False)
+        Me.m_SortedByNumberAscending = (e.Column = 0) AndAlso ColumnSortOrder(e.Column) = System.Windows.Forms.SortOrder.Ascending
         RaiseEvent SortOrderChanged(m_SortedByNumberAscending)
         ' Assigning ListViewItemSorter re-sorts the list at once. No separate Sort call is
         ' needed.
@@ -1256,12 +1253,10 @@ Partial Public Class InteropListView
             lv.Items(i).Text = Format(i + 1, "0000")
         Next
         lv.EndUpdate()
-        ' currentSortedColumnOrder holds the SortOrder value: 1 is Ascending and 2 is
-        ' Descending.
         If Not currentSortedColumn = 0 Then
-            If currentSortedColumnOrder = 1 Then
+            If currentSortedColumnOrder = SortOrder.Ascending Then
                 lv.ListViewItemSorter = New ListViewItemComparer(currentSortedColumn, SortOrder.Ascending)
-            ElseIf currentSortedColumnOrder = 2 Then
+            ElseIf currentSortedColumnOrder = SortOrder.Descending Then
                 lv.ListViewItemSorter = New ListViewItemComparer(currentSortedColumn, SortOrder.Descending)
             End If
         End If
@@ -1273,7 +1268,6 @@ Partial Public Class InteropListView
     ''' </summary>
     Private Function Convert(ByVal text() As String, ByVal encoding As Integer, Optional ByVal DoNotConvertLastItem As Boolean = True) As String()
         Dim i As Integer
-        i = 0
         For i = 0 To text.Length - 1
             If DoNotConvertLastItem = True And i = text.Length - 1 Then
                 Exit For
@@ -1371,8 +1365,7 @@ Partial Public Class InteropListView
         Dim g As Graphics = Graphics.FromHwnd(Me.Handle)
         Dim sf As StringFormat = StringFormat.GenericTypographic
         sf.FormatFlags = StringFormatFlags.FitBlackBox Or StringFormatFlags.MeasureTrailingSpaces Or StringFormatFlags.LineLimit Or StringFormatFlags.NoClip
-        Dim retSize As New SizeF
-        retSize = g.MeasureString(szText, f, Integer.MaxValue, sf)
+        Dim retSize As SizeF = g.MeasureString(szText, f, Integer.MaxValue, sf)
         g.Dispose()
         sf.Dispose()
         Return retSize
@@ -1679,13 +1672,9 @@ Partial Public Class InteropListView
                         Case SortOrder.Ascending
                             item.fmt = item.fmt And Not HDITEM.Formatter.SortDown
                             item.fmt = item.fmt Or HDITEM.Formatter.SortUp
-                            Exit Select
                         Case SortOrder.Descending
                             item.fmt = item.fmt And Not HDITEM.Formatter.SortUp
                             item.fmt = item.fmt Or HDITEM.Formatter.SortDown
-                            Exit Select
-                        Case Else
-                            Exit Select
                     End Select
                 Else
                     item.fmt = item.fmt And Not HDITEM.Formatter.SortDown And Not HDITEM.Formatter.SortUp
@@ -1710,12 +1699,12 @@ Partial Public Class InteropListView
         Implements IComparer
         Private col As Integer
         Private sortOrder As System.Windows.Forms.SortOrder
-        '
+
         Public Sub New(ByVal column As Integer, ByVal order As System.Windows.Forms.SortOrder)
             col = column
             sortOrder = order
         End Sub
-        '
+
         Public Function Compare(ByVal x As Object, ByVal y As Object) As Integer Implements IComparer.Compare
             Dim output As Integer
             Dim columnText As String = DirectCast(x, ListViewItem).SubItems(col).Text
@@ -1726,21 +1715,20 @@ Partial Public Class InteropListView
                 ' Any order other than Ascending, None included, takes the descending branch.
                 If sortOrder = System.Windows.Forms.SortOrder.Ascending Then
                     If Not isNumber Then
-                        output = [String].Compare(DirectCast(x, ListViewItem).SubItems(col).Text, DirectCast(y, ListViewItem).SubItems(col).Text)
+                        output = String.Compare(DirectCast(x, ListViewItem).SubItems(col).Text, DirectCast(y, ListViewItem).SubItems(col).Text)
                     Else
                         Dim xFloat As Single = CSng(DirectCast(x, ListViewItem).SubItems(col).Text)
                         Dim yFloat As Single = CSng(DirectCast(y, ListViewItem).SubItems(col).Text)
                         output = xFloat.CompareTo(yFloat)
                     End If
                 ElseIf Not isNumber Then
-                    output = [String].Compare(DirectCast(y, ListViewItem).SubItems(col).Text, DirectCast(x, ListViewItem).SubItems(col).Text)
+                    output = String.Compare(DirectCast(y, ListViewItem).SubItems(col).Text, DirectCast(x, ListViewItem).SubItems(col).Text)
                 Else
                     Dim xFloat As Single = CSng(DirectCast(x, ListViewItem).SubItems(col).Text)
                     Dim yFloat As Single = CSng(DirectCast(y, ListViewItem).SubItems(col).Text)
                     output = yFloat.CompareTo(xFloat)
                 End If
             Catch ex As System.Exception
-                Dim errMsg As String = ex.Message
             End Try
             Return output
         End Function
